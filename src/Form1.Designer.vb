@@ -187,6 +187,7 @@ Partial Class Form1
 					Or System.Windows.Forms.AnchorStyles.Left) _
 					Or System.Windows.Forms.AnchorStyles.Right), System.Windows.Forms.AnchorStyles)
 		Me.Выбор_файлов.BackColor = System.Drawing.SystemColors.Window
+		Me.Выбор_файлов.ContextMenu = Me.Меню
 		Me.Выбор_файлов.GridLines = True
 		Me.Выбор_файлов.Location = New System.Drawing.Point(0, 128)
 		Me.Выбор_файлов.Name = "Выбор_файлов"
@@ -648,6 +649,7 @@ Partial Class Form1
 		'
 		Me.AutoScaleBaseSize = New System.Drawing.Size(5, 13)
 		Me.ClientSize = New System.Drawing.Size(642, 457)
+		Me.Menu = Me.Главно_меню
 		Me.Controls.Add(Me.Выбор_файлов)
 		Me.Controls.Add(Me.ToolBar2)
 		Me.Controls.Add(Me.ToolBar1)

@@ -63,7 +63,7 @@ Public Class Form1
             Выбор_файлов.Columns.Add("Length", 100, HorizontalAlignment.Left)
             Выбор_файлов.Columns.Add("Creation time", 100, HorizontalAlignment.Left)
             Выбор_файлов.Columns.Add("Attributes", 100, HorizontalAlignment.Left)
-            inSysIMageList(i) = SHGetFileInfo(Nothing, 0, shfi, Marshal.SizeOf(shfi), SHGFI.SYSICONINDEX Or i)
+            inSysIMageList(i) = SHGetFileInfo("", 0, shfi, Marshal.SizeOf(shfi), SHGFI.SYSICONINDEX Or i)
             SendMessage(Выбор_файлов.Handle, LVM_SETIMAGELIST, i, (inSysIMageList(i)))
         Next i
     End Sub
@@ -642,7 +642,7 @@ m:
 
     End Sub
 
-    Private Sub В_подпапках_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub В_подпапках_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem23.Click
 
         'Щелчок на стандартной кнопке Поиск во вложенных папках
         Выбор_файлов.Columns.Clear()
@@ -676,7 +676,7 @@ m:
         End If
     End Sub
 
-    Private Sub По_названию_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub По_названию_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem21.Click
 
         'Щелчок на стандартной кнопке по названию
         Выбор_файлов.Columns.Clear()
@@ -711,7 +711,7 @@ m:
 
     End Sub
 
-    Private Sub По_названию_в_подкаталогах_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub По_названию_в_подкаталогах_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem22.Click
 
         'Щелчок на стандартной кнопке по названию
         Выбор_файлов.Columns.Clear()
@@ -765,7 +765,7 @@ m:
     End Sub
 
     Private Sub Вызов_справки_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Вызов_справки.Click
-        Help.ShowHelp(Me, "Справка.chm")
+        Help.ShowHelp(Me, "Help.chm")
     End Sub
 
     Private Sub MenuItem5_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem5.Click
@@ -838,7 +838,7 @@ m:
         Next
     End Sub
 
-    Private Sub MenuItem16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
+    Private Sub MenuItem16_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MenuItem16.Click
 
         'Щелчок на контекстном меню Поиск в папках
         Выбор_файлов.Columns.Clear()
