@@ -66,7 +66,7 @@ Public Class Пароль
             File.WriteAllBytes(Form1.Путь_файла, Данные)
         Catch ex As CryptographicException
             File.Move(Имя, Form1.Путь_файла)
-            RaiseEvent Сообщение_об_ошибке(ex.Message & " " & Form1.Путь_файла)
+            RaiseEvent Сообщение_об_ошибке(Form1.Путь_файла & ": " & ex.Message)
         End Try
     End Sub
 

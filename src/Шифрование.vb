@@ -6,6 +6,7 @@ Imports System.Security.Cryptography
 Public Class Шифрование
 
     Private Const Итерации As Integer = 10000
+    Private Const Отказ As String = "Wrong password, or the file is not encrypted."
 
     Public Shared Function Зашифровать(ByVal Данные() As Byte, ByVal Пароль As String) As Byte()
         Dim Соль(15) As Byte
@@ -28,7 +29,7 @@ Public Class Шифрование
 
     'Неверный пароль или незашифрованные данные: CryptographicException
     Public Shared Function Расшифровать(ByVal Данные() As Byte, ByVal Пароль As String) As Byte()
-        If Данные.Length < 80 Then Throw New CryptographicException("The data is not encrypted")
+        If Данные.Length < 80 Then Throw New CryptographicException(Отказ)
         Dim Соль(15) As Byte
         Array.Copy(Данные, Соль, 16)
         Dim Ключи As New Rfc2898DeriveBytes(Пароль, Соль, Итерации)
@@ -36,7 +37,7 @@ Public Class Шифрование
             Шифр.Key = Ключи.GetBytes(32)
             Dim Длина As Integer = Данные.Length - 32
             Dim Код() As Byte = New HMACSHA256(Ключи.GetBytes(32)).ComputeHash(Данные, 0, Длина)
-            If Not Код.SequenceEqual(Данные.Skip(Длина)) Then Throw New CryptographicException("Wrong password")
+            If Not Код.SequenceEqual(Данные.Skip(Длина)) Then Throw New CryptographicException(Отказ)
             Dim Вектор(15) As Byte
             Array.Copy(Данные, 16, Вектор, 0, 16)
             Шифр.IV = Вектор
