@@ -86,8 +86,7 @@ Public Class ПарольTests
     <Fact>
     Public Sub Без_пароля_файл_не_трогается()
         Dim Путь As String = Файл(New Byte() {1, 2, 3})
-        Enc.Шифровать_файл(Путь)
-        Assert.Throws(Of FileNotFoundException)(Sub() Форма.Транспортировка())
+        Assert.Throws(Of FileNotFoundException)(Sub() Шифровать(Путь))
         Расшифровать(Путь)
         Assert.Equal(New Byte() {1, 2, 3}, File.ReadAllBytes(Путь))
         Assert.Equal(2, Ошибки.Count)
