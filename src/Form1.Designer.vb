@@ -433,7 +433,7 @@ Partial Class Form1
 		'Открыть1
 		'
 		Me.Открыть1.Index = 0
-		Me.Открыть1.Shortcut = System.Windows.Forms.Shortcut.AltF4
+		Me.Открыть1.Shortcut = System.Windows.Forms.Shortcut.CtrlO
 		Me.Открыть1.Text = "Open"
 		'
 		'Просмотреть

@@ -58,6 +58,7 @@ Public Class Form1
         Dim shfi As SHFILEINFO
         For i As Int16 = 0 To 1
             'Создание столбцов
+            Выбор_файлов.Columns.Clear()
             Выбор_файлов.Columns.Add("File Name", 100, HorizontalAlignment.Left)
             Выбор_файлов.Columns.Add("Extension", 100, HorizontalAlignment.Left)
             Выбор_файлов.Columns.Add("Length", 100, HorizontalAlignment.Left)
@@ -76,7 +77,7 @@ Public Class Form1
         ' Размер структуры в байтах.
         Dim cbFileInfo As Integer = Marshal.SizeOf(shfi)
         ' Флаги, определяющие требуемую информацию.
-        Dim flags As SHGFI = SHGFI.ICON Or SHGFI.SMALLICON
+        Dim flags As SHGFI = SHGFI.SYSICONINDEX Or SHGFI.SMALLICON
         ' Отключение обновления элемента управления.
         Выбор_файлов.BeginUpdate()
         ' Очистка элемента управления.
@@ -130,7 +131,7 @@ Public Class Form1
             'Размер структуры в байтах.
             Dim cbFileInfo As Integer = Marshal.SizeOf(shfi)
             'Флаги, определяющие требуемую информацию.
-            Dim flags As SHGFI = SHGFI.ICON Or SHGFI.SMALLICON
+            Dim flags As SHGFI = SHGFI.SYSICONINDEX Or SHGFI.SMALLICON
             If Открыть_файл.ShowDialog = DialogResult.OK Then
                 Имя_файла = New FileInfo(Открыть_файл.FileName)
                 For I As Integer = 0 To Открыть_файл.FileNames.Length - 1
@@ -169,6 +170,7 @@ Public Class Form1
 m:
             Try
                 For I As Integer = 0 To CInt(Выбор_файлов.SelectedItems.Count) - 1
+                    If Выбор_файлов.SelectedItems.Count = 0 Then Exit For
                     Путь_файла = Список_файлов.Items.Item(Выбор_файлов.SelectedIndices(I))
                     Относительный_путь_файла = New FileInfo(Путь_файла)
                     Enc.Шифровать_файл(Trim(Список_файлов.Items.Item(Выбор_файлов.SelectedIndices(I))))
@@ -178,7 +180,8 @@ m:
                     I = I - 1
                 Next
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical, Заголовок)
+                Exit Sub
             End Try
             MsgBox("Encryption complete.", MsgBoxStyle.Information, "Message")
         End If
@@ -198,6 +201,7 @@ m:
 m1:
             Try
                 For I As Integer = 0 To Выбор_файлов.SelectedItems.Count
+                    If Выбор_файлов.SelectedItems.Count = 0 Then Exit For
                     Dim File As New FileInfo(Список_файлов.Items(Выбор_файлов.SelectedIndices(I)))
                     Путь_файла = Список_файлов.Items.Item(Выбор_файлов.SelectedIndices(I))
                     Относительный_путь_файла = New FileInfo(Путь_файла)
@@ -208,7 +212,8 @@ m1:
                     I = I - 1
                 Next
             Catch ex As Exception
-
+                MsgBox(ex.Message, MsgBoxStyle.Critical, Заголовок)
+                Exit Sub
             End Try
             MsgBox("Decryption complete.", MsgBoxStyle.Information, "Message")
         End If
@@ -227,7 +232,7 @@ m1:
             'Размер структуры в байтах.
             Dim cbFileInfo As Integer = Marshal.SizeOf(shfi)
             'Флаги, определяющие требуемую информацию.
-            Dim flags As SHGFI = SHGFI.ICON Or SHGFI.SMALLICON
+            Dim flags As SHGFI = SHGFI.SYSICONINDEX Or SHGFI.SMALLICON
             If Директория.ShowDialog = DialogResult.OK Then
                 Dim s As New Поиск(Расширения.Text)
                 'Параметрами являются имя папки и переключатель, 
@@ -271,7 +276,7 @@ m1:
             'Размер структуры в байтах.
             Dim cbFileInfo As Integer = Marshal.SizeOf(shfi)
             'Флаги, определяющие требуемую информацию.
-            Dim flags As SHGFI = SHGFI.ICON Or SHGFI.SMALLICON
+            Dim flags As SHGFI = SHGFI.SYSICONINDEX Or SHGFI.SMALLICON
             If Директория.ShowDialog = DialogResult.OK Then
                 Dim s As New Поиск(Расширения.Text)
                 'Параметрами являются имя папки и переключатель, 
@@ -311,7 +316,7 @@ m1:
             Столбцы()
             Dim shfi As New SHFILEINFO
             Dim cbFileInfo As Integer = Marshal.SizeOf(shfi)
-            Dim flags As SHGFI = SHGFI.ICON Or SHGFI.SMALLICON
+            Dim flags As SHGFI = SHGFI.SYSICONINDEX Or SHGFI.SMALLICON
             If Директория.ShowDialog = DialogResult.OK Then
                 Dim s As New Поиск(Название.Text + Расширения.Text)
                 s.Search(Директория.SelectedPath, False)
@@ -348,7 +353,7 @@ m1:
             Столбцы()
             Dim shfi As New SHFILEINFO
             Dim cbFileInfo As Integer = Marshal.SizeOf(shfi)
-            Dim flags As SHGFI = SHGFI.ICON Or SHGFI.SMALLICON
+            Dim flags As SHGFI = SHGFI.SYSICONINDEX Or SHGFI.SMALLICON
             If Директория.ShowDialog = DialogResult.OK Then
                 Dim s As New Поиск(Название.Text + Расширения.Text)
                 s.Search(Директория.SelectedPath, True)
@@ -394,13 +399,14 @@ m1:
                 Exit Sub
             End Try
             Dim C As New FileInfo(b.DirectoryName)
+            If C.DirectoryName Is Nothing Then Exit Sub 'корень диска: выше подниматься некуда
             Dim s As New Поиск("*.*") 'ищем в указанной папке
             s.Search(C.DirectoryName, False)
             Выбор_файлов.Items.Clear() 'очистка списка
             Список_файлов.Items.Clear()
             Dim shfi As New SHFILEINFO
             Dim cbFileInfo As Integer = Marshal.SizeOf(shfi)
-            Dim flags As SHGFI = SHGFI.ICON Or SHGFI.SMALLICON
+            Dim flags As SHGFI = SHGFI.SYSICONINDEX Or SHGFI.SMALLICON
             Dim iFileCount As Integer = 0
             Dim Файл As FileInfo
             For Each Файл In s.Matches
@@ -426,7 +432,7 @@ m1:
             Next Файл
             'Отображение папок
             Try
-                Отображение.Text = Файл.DirectoryName
+                Отображение.Text = C.DirectoryName
             Catch ex As Exception
                 Exit Sub
             End Try
@@ -522,7 +528,7 @@ m1:
         Столбцы()
         Dim shfi As New SHFILEINFO
         Dim cbFileInfo As Integer = Marshal.SizeOf(shfi)
-        Dim flags As SHGFI = SHGFI.ICON Or SHGFI.SMALLICON
+        Dim flags As SHGFI = SHGFI.SYSICONINDEX Or SHGFI.SMALLICON
         If Открыть_файл.ShowDialog = DialogResult.OK Then
             Имя_файла = New FileInfo(Открыть_файл.FileName)
             For I As Integer = 0 To Открыть_файл.FileNames.Length - 1
@@ -569,6 +575,7 @@ m1:
 m:
         Try
             For I As Integer = 0 To CInt(Выбор_файлов.SelectedItems.Count) - 1
+                If Выбор_файлов.SelectedItems.Count = 0 Then Exit For
                 Путь_файла = Список_файлов.Items.Item(Выбор_файлов.SelectedIndices(I))
                 Относительный_путь_файла = New FileInfo(Путь_файла)
                 Enc.Шифровать_файл(Trim(Список_файлов.Items.Item(Выбор_файлов.SelectedIndices(I))))
@@ -578,7 +585,8 @@ m:
                 I = I - 1
             Next
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, Заголовок)
+            Exit Sub
         End Try
         MsgBox("Encryption complete.", MsgBoxStyle.Information, "Message")
     End Sub
@@ -593,6 +601,7 @@ m:
 m:
         Try
             For I As Integer = 0 To Выбор_файлов.SelectedItems.Count
+                If Выбор_файлов.SelectedItems.Count = 0 Then Exit For
                 Dim File As New FileInfo(Список_файлов.Items(Выбор_файлов.SelectedIndices(I)))
                 Путь_файла = Список_файлов.Items.Item(Выбор_файлов.SelectedIndices(I))
                 Относительный_путь_файла = New FileInfo(Путь_файла)
@@ -603,7 +612,8 @@ m:
                 I = I - 1
             Next
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, Заголовок)
+            Exit Sub
         End Try
         MsgBox("Decryption complete.", MsgBoxStyle.Information, "Message")
     End Sub
@@ -616,7 +626,7 @@ m:
         Столбцы()
         Dim shfi As New SHFILEINFO
         Dim cbFileInfo As Integer = Marshal.SizeOf(shfi)
-        Dim flags As SHGFI = SHGFI.ICON Or SHGFI.SMALLICON
+        Dim flags As SHGFI = SHGFI.SYSICONINDEX Or SHGFI.SMALLICON
         If Директория.ShowDialog = DialogResult.OK Then
             Dim s As New Поиск(Расширения.Text)
             s.Search(Директория.SelectedPath, False)
@@ -651,7 +661,7 @@ m:
         Столбцы()
         Dim shfi As New SHFILEINFO
         Dim cbFileInfo As Integer = Marshal.SizeOf(shfi)
-        Dim flags As SHGFI = SHGFI.ICON Or SHGFI.SMALLICON
+        Dim flags As SHGFI = SHGFI.SYSICONINDEX Or SHGFI.SMALLICON
         If Директория.ShowDialog = DialogResult.OK Then
             Dim s As New Поиск(Расширения.Text)
             s.Search(Директория.SelectedPath, True)
@@ -685,7 +695,7 @@ m:
         Столбцы()
         Dim shfi As New SHFILEINFO
         Dim cbFileInfo As Integer = Marshal.SizeOf(shfi)
-        Dim flags As SHGFI = SHGFI.ICON Or SHGFI.SMALLICON
+        Dim flags As SHGFI = SHGFI.SYSICONINDEX Or SHGFI.SMALLICON
         If Директория.ShowDialog = DialogResult.OK Then
             Dim s As New Поиск(Название.Text + Расширения.Text)
             s.Search(Директория.SelectedPath, False)
@@ -720,7 +730,7 @@ m:
         Столбцы()
         Dim shfi As New SHFILEINFO
         Dim cbFileInfo As Integer = Marshal.SizeOf(shfi)
-        Dim flags As SHGFI = SHGFI.ICON Or SHGFI.SMALLICON
+        Dim flags As SHGFI = SHGFI.SYSICONINDEX Or SHGFI.SMALLICON
         If Директория.ShowDialog = DialogResult.OK Then
             Dim s As New Поиск(Название.Text + Расширения.Text)
             s.Search(Директория.SelectedPath, True)
@@ -784,6 +794,7 @@ m:
 m:
         Try
             For I As Integer = 0 To CInt(Выбор_файлов.SelectedItems.Count) - 1
+                If Выбор_файлов.SelectedItems.Count = 0 Then Exit For
                 Путь_файла = Список_файлов.Items.Item(Выбор_файлов.SelectedIndices(I))
                 Относительный_путь_файла = New FileInfo(Путь_файла)
                 Enc.Шифровать_файл(Trim(Список_файлов.Items.Item(Выбор_файлов.SelectedIndices(I))))
@@ -793,6 +804,8 @@ m:
                 I = I - 1
             Next
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, Заголовок)
+            Exit Sub
         End Try
         MsgBox("Encryption complete.", MsgBoxStyle.Information, "Message")
     End Sub
@@ -807,6 +820,7 @@ m:
 m:
         Try
             For I As Integer = 0 To Выбор_файлов.SelectedItems.Count
+                If Выбор_файлов.SelectedItems.Count = 0 Then Exit For
                 Dim File As New FileInfo(Список_файлов.Items(Выбор_файлов.SelectedIndices(I)))
                 Путь_файла = Список_файлов.Items.Item(Выбор_файлов.SelectedIndices(I))
                 Относительный_путь_файла = New FileInfo(Путь_файла)
@@ -817,7 +831,8 @@ m:
                 I = I - 1
             Next
         Catch ex As Exception
-
+            MsgBox(ex.Message, MsgBoxStyle.Critical, Заголовок)
+            Exit Sub
         End Try
         MsgBox("Decryption complete", MsgBoxStyle.Information, "Message")
     End Sub
@@ -847,7 +862,7 @@ m:
         Столбцы()
         Dim shfi As New SHFILEINFO
         Dim cbFileInfo As Integer = Marshal.SizeOf(shfi)
-        Dim flags As SHGFI = SHGFI.ICON Or SHGFI.SMALLICON
+        Dim flags As SHGFI = SHGFI.SYSICONINDEX Or SHGFI.SMALLICON
         If Директория.ShowDialog = DialogResult.OK Then
             Dim s As New Поиск(Расширения.Text)
             s.Search(Директория.SelectedPath, False)
@@ -882,7 +897,7 @@ m:
         Столбцы()
         Dim shfi As New SHFILEINFO
         Dim cbFileInfo As Integer = Marshal.SizeOf(shfi)
-        Dim flags As SHGFI = SHGFI.ICON Or SHGFI.SMALLICON
+        Dim flags As SHGFI = SHGFI.SYSICONINDEX Or SHGFI.SMALLICON
         If Директория.ShowDialog = DialogResult.OK Then
             Dim s As New Поиск(Расширения.Text)
             s.Search(Директория.SelectedPath, True)
@@ -915,7 +930,7 @@ m:
         Столбцы()
         Dim shfi As New SHFILEINFO
         Dim cbFileInfo As Integer = Marshal.SizeOf(shfi)
-        Dim flags As SHGFI = SHGFI.ICON Or SHGFI.SMALLICON
+        Dim flags As SHGFI = SHGFI.SYSICONINDEX Or SHGFI.SMALLICON
         If Директория.ShowDialog = DialogResult.OK Then
             Dim s As New Поиск(Название.Text + Расширения.Text)
             s.Search(Директория.SelectedPath, False)
@@ -950,7 +965,7 @@ m:
         Столбцы()
         Dim shfi As New SHFILEINFO
         Dim cbFileInfo As Integer = Marshal.SizeOf(shfi)
-        Dim flags As SHGFI = SHGFI.ICON Or SHGFI.SMALLICON
+        Dim flags As SHGFI = SHGFI.SYSICONINDEX Or SHGFI.SMALLICON
         If Директория.ShowDialog = DialogResult.OK Then
             Dim s As New Поиск(Название.Text + Расширения.Text)
             s.Search(Директория.SelectedPath, True)
@@ -1038,6 +1053,7 @@ m:
         Dim Объект As Object
         Try
             For I As Integer = 0 To 100000
+                If I = e.Data.GetData(DataFormats.FileDrop).Length Then Exit For
                 Объект = e.Data.GetData(DataFormats.FileDrop).GetValue(I)
                 Имя_файла = New FileInfo(Объект)
                 Путь_файла = Имя_файла.FullName
@@ -1046,6 +1062,8 @@ m:
                 Транспортировка()
             Next
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, Заголовок)
+            Exit Sub
         End Try
         MsgBox("Encryption complete", MsgBoxStyle.Information, Заголовок)
     End Sub
@@ -1061,6 +1079,7 @@ m:
         Dim Объект As Object
         Try
             For I As Integer = 0 To 100000
+                If I = e.Data.GetData(DataFormats.FileDrop).Length Then Exit For
                 Объект = e.Data.GetData(DataFormats.FileDrop).GetValue(I)
                 Имя_файла = New FileInfo(Объект)
                 Файл = New FileInfo(Имя_файла.FullName)
@@ -1070,6 +1089,8 @@ m:
                 Enc.Расшифровать_файл(Trim(Файл.Name))
             Next
         Catch ex As Exception
+            MsgBox(ex.Message, MsgBoxStyle.Critical, Заголовок)
+            Exit Sub
         End Try
         MsgBox("Decryption complete", MsgBoxStyle.Information, Заголовок)
     End Sub
@@ -1082,7 +1103,7 @@ m:
 
     Private Sub Защита_файлов_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         Строка = GetSetting("Power Encrypt", "Lock", "Password", "")
-        If Строка <> "" AndAlso InputBox("Set the password", "Password", "") <> Строка Then
+        If Строка <> "" AndAlso Not Power_Encrypt_trial_Eng.Шифрование.Совпадает(InputBox("Set the password", "Password", ""), Строка) Then
             MsgBox("Passwords do not match", MsgBoxStyle.Critical, Заголовок)
             End
         End If
@@ -1114,7 +1135,7 @@ m:
         Столбцы()
         Dim shfi As New SHFILEINFO
         Dim cbFileInfo As Integer = Marshal.SizeOf(shfi)
-        Dim flags As SHGFI = SHGFI.ICON Or SHGFI.SMALLICON
+        Dim flags As SHGFI = SHGFI.SYSICONINDEX Or SHGFI.SMALLICON
         For I As Integer = 0 To 100000
             Dim Путь As String
             Dim Объект As Object
@@ -1134,7 +1155,7 @@ m:
                 Список_файлов.Items.Add(Имя_файла.FullName)
                 Элемент.SubItems.Add(Имя_файла.Extension)
                 Элемент.SubItems.Add(CStr(Имя_файла.Length))
-                Элемент.SubItems.Add(Имя_файла.LastAccessTime.ToString())
+                Элемент.SubItems.Add(Имя_файла.CreationTime.ToString())
                 Элемент.SubItems.Add(Имя_файла.Attributes.ToString())
             Catch ex As Exception
                 Exit For
@@ -1167,7 +1188,7 @@ m:
         Список_файлов.Items.Clear()
         Dim shfi As New SHFILEINFO
         Dim cbFileInfo As Integer = Marshal.SizeOf(shfi)
-        Dim flags As SHGFI = SHGFI.ICON Or SHGFI.SMALLICON
+        Dim flags As SHGFI = SHGFI.SYSICONINDEX Or SHGFI.SMALLICON
         I = 0
         Dim Файл As FileInfo
         For Each Файл In s.Matches

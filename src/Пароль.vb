@@ -29,7 +29,7 @@ Public Class Пароль
             RaiseEvent Сообщение_об_ошибке("Passwords do not match. Enter the password again.")
             Return False
         End If
-        SaveSetting("Power Encrypt", "Lock", "Password", Текст)
+        SaveSetting("Power Encrypt", "Lock", "Password", Шифрование.Отпечаток(Текст))
         Form1.Пароль_папки = Текст
         RaiseEvent Простое_сообщение("Password created.")
         Return True
@@ -37,7 +37,7 @@ Public Class Пароль
 
     'Проверка введённого пароля
     Public Sub c(ByVal Текст As String)
-        If Текст <> GetSetting("Power Encrypt", "Lock", "Password", "") Then
+        If Not Шифрование.Совпадает(Текст, GetSetting("Power Encrypt", "Lock", "Password", "")) Then
             RaiseEvent Сообщение_об_ошибке("Wrong password.")
             Return
         End If
@@ -45,15 +45,12 @@ Public Class Пароль
         RaiseEvent Простое_сообщение("Password confirmed.")
     End Sub
 
-    'Зашифрованный файл остаётся в рабочей папке под тем же именем, исходный удаляется
+    'Зашифрованный файл записывается в рабочую папку под тем же именем, затем исходный удаляется
     Public Sub Шифровать_файл(ByVal Путь As String)
-        If Form1.Пароль_папки = "" Then
-            RaiseEvent Сообщение_об_ошибке(Нет_пароля)
-            Return
-        End If
+        If Form1.Пароль_папки = "" Then Throw New CryptographicException(Нет_пароля)
         Dim Данные() As Byte = Шифрование.Зашифровать(File.ReadAllBytes(Путь), Form1.Пароль_папки)
-        File.Delete(Путь)
         File.WriteAllBytes(Path.GetFileName(Путь), Данные)
+        If StrComp(Path.GetFullPath(Path.GetFileName(Путь)), Путь, CompareMethod.Text) <> 0 Then File.Delete(Путь)
     End Sub
 
     'Файл из рабочей папки расшифровывается на прежнее место Form1.Путь_файла;

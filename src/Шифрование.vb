@@ -27,6 +27,18 @@ Public Class Шифрование
         End Using
     End Function
 
+    'Хранимый вид пароля: соль (16 байт) и ключ PBKDF2 из пароля (32 байта), в Base64 (24 и 44 знака)
+    Public Shared Function Отпечаток(ByVal Пароль As String, Optional ByVal Соль() As Byte = Nothing) As String
+        Dim Ключи As Rfc2898DeriveBytes = If(Соль Is Nothing, New Rfc2898DeriveBytes(Пароль, 16, Итерации), New Rfc2898DeriveBytes(Пароль, Соль, Итерации))
+        Return Convert.ToBase64String(Ключи.Salt) & Convert.ToBase64String(Ключи.GetBytes(32))
+    End Function
+
+    'Хранимое значение другой длины записано в прежнем виде, самим паролем
+    Public Shared Function Совпадает(ByVal Пароль As String, ByVal Хранимый As String) As Boolean
+        If Хранимый.Length <> 68 Then Return Пароль = Хранимый
+        Return Отпечаток(Пароль, Convert.FromBase64String(Хранимый.Substring(0, 24))) = Хранимый
+    End Function
+
     'Неверный пароль или незашифрованные данные: CryptographicException
     Public Shared Function Расшифровать(ByVal Данные() As Byte, ByVal Пароль As String) As Byte()
         If Данные.Length < 80 Then Throw New CryptographicException(Отказ)

@@ -77,7 +77,7 @@ Public Class Form1Tests
             Нажать(Форма.Подтвердить_пароль)
         Next
         Assert.Equal({"Enter the password.", "Confirm password", "Passwords do not match. Enter the password again.", "Confirm password", "Password created."}, Окна.Сообщения)
-        Assert.Equal(Диалоги.Пароль_программы, GetSetting("Power Encrypt", "Lock", "Password"))
+        Assert.DoesNotContain(Диалоги.Пароль_программы, GetSetting("Power Encrypt", "Lock", "Password"))
         Форма.Close()
         Form1.Пароль_папки = ""
         Окна.Сообщения.Clear()
@@ -89,6 +89,10 @@ Public Class Form1Tests
         Assert.Equal("Password", Окна.Сообщения(0))
         Assert.Equal({"Wrong password.", "Password confirmed."}, Окна.Сообщения.Skip(2))
         Assert.Equal(Диалоги.Пароль_программы, Form1.Пароль_папки)
+        'Пароль, сохранённый в прежнем виде, без отпечатка
+        SaveSetting("Power Encrypt", "Lock", "Password", Диалоги.Пароль_программы)
+        Нажать(Форма.Подтвердить_пароль)
+        Assert.Equal("Password confirmed.", Окна.Сообщения.Last())
     End Sub
 
     <Fact>
@@ -101,6 +105,9 @@ Public Class Form1Tests
         Dim Строка As ListViewItem = Форма.Выбор_файлов.Items(1)
         Assert.Equal({"b.doc", ".doc", "5", New FileInfo(b).CreationTime.ToString(), New FileInfo(b).Attributes.ToString()},
                      Строка.SubItems.Cast(Of ListViewItem.ListViewSubItem).Select(Function(s) s.Text))
+        Форма.MenuItem9.PerformClick()
+        Assert.True(Форма.GetType().GetMethod("ProcessCmdKey", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Форма, {New Message, Keys.Control Or Keys.O}))
+        Assert.Equal({a, b}, Пути())
     End Sub
 
     <Fact>
@@ -113,25 +120,48 @@ Public Class Form1Tests
         Assert.Equal("Such file already exists in the file selection window", Окна.Сообщения.Last())
     End Sub
 
+    'Панель инструментов, меню Encryption и контекстное меню
     <Fact>
     Public Sub Выбранные_файлы_шифруются_и_расшифровываются_на_своих_местах()
         Dim a As String = Файл("a.txt", "abc"), b As String = Файл("sub/b.doc", "hello")
         Form1.Пароль_папки = Диалоги.Пароль_программы
-        Бросить(Форма.Выбор_файлов, a, b)
         Нажать(Форма.Шифрование)
         Форма.MenuItem8.PerformClick()
         Assert.Equal({"Select file or files for encrypt.", "Select file or files for decrypt."}, Окна.Сообщения)
-        Выделить_все()
-        Форма.MenuItem7.PerformClick()
-        Assert.Equal("Encryption complete.", Окна.Сообщения.Last())
-        Assert.Empty(Пути())
-        Assert.NotEqual("abc", File.ReadAllText(a))
-        Бросить(Форма.Выбор_файлов, a, b)
-        Выделить_все()
-        Форма.Расшифровать1.PerformClick()
-        Assert.Empty(Пути())
-        Assert.Equal({"abc", "hello"}, {File.ReadAllText(a), File.ReadAllText(b)})
+        Dim Шифровать() As Action = {Sub() Нажать(Форма.Шифрование), AddressOf Форма.Шифровать1.PerformClick, AddressOf Форма.MenuItem7.PerformClick}
+        Dim Расшифровать() As Action = {Sub() Нажать(Форма.Расшифровка), AddressOf Форма.Расшифровать1.PerformClick, AddressOf Форма.MenuItem8.PerformClick}
+        For I As Integer = 0 To 2
+            Окна.Сообщения.Clear()
+            Бросить(Форма.Выбор_файлов, a, b)
+            Выделить_все()
+            Шифровать(I)()
+            Assert.Empty(Пути())
+            Assert.NotEqual("abc", File.ReadAllText(a))
+            Бросить(Форма.Выбор_файлов, a, b)
+            Выделить_все()
+            Расшифровать(I)()
+            Assert.Empty(Пути())
+            Assert.Equal({"abc", "hello"}, {File.ReadAllText(a), File.ReadAllText(b)})
+            Assert.Equal({"Encryption complete", "Decryption complete"}, Окна.Сообщения.Select(Function(m) m.TrimEnd("."c)))
+        Next
         Assert.Empty(Directory.GetFiles(Environment.CurrentDirectory))
+    End Sub
+
+    'Файл не проходит через рабочую папку (там папка с его именем): ошибка вместо сообщения о завершении
+    <Fact>
+    Public Sub Ошибка_файла_сообщается_и_файл_остаётся()
+        Dim a As String = Файл("a.txt", "abc")
+        Form1.Пароль_папки = Диалоги.Пароль_программы
+        Directory.CreateDirectory("a.txt")
+        For Each Действие As Action In {Sub() Нажать(Форма.Шифрование), Sub() Нажать(Форма.Расшифровка), Sub() Бросить(Форма.Панель_шифрования, a), Sub() Бросить(Форма.Панель_расшифровки, a)}
+            Окна.Сообщения.Clear()
+            Форма.MenuItem9.PerformClick()
+            Бросить(Форма.Выбор_файлов, a)
+            Выделить_все()
+            Действие()
+            Assert.DoesNotContain("complete", Окна.Сообщения.Single())
+            Assert.Equal("abc", File.ReadAllText(a))
+        Next
     End Sub
 
     <Fact>
@@ -160,7 +190,7 @@ Public Class Form1Tests
         Form1.Пароль_папки = ""
         Бросить(Форма.Панель_шифрования, b)
         Assert.Equal("abc", File.ReadAllText(b))
-        Assert.Equal({"Confirm or create the password first.", "Encryption complete"}, Окна.Сообщения.Skip(4))
+        Assert.Equal({"Confirm or create the password first."}, Окна.Сообщения.Skip(4))
     End Sub
 
     <Fact>
@@ -196,6 +226,16 @@ Public Class Form1Tests
         Форма.Выбор_файлов.Items(2).Selected = True
         Вызвать(Форма.Выбор_файлов, "OnDoubleClick", EventArgs.Empty)
         Assert.Equal({"f.txt", "h.txt", "w"}, Имена())
+        'Папка без файлов, только с подпапками
+        Нажать(Форма.Вверх)
+        Нажать(Форма.Вверх)
+        Assert.Equal({"work", "x"}, Имена())
+        Assert.Equal(Папка, Форма.Отображение.Text)
+        'До корня и ещё раз вверх
+        For Each Часть As String In Папка.Split(Path.DirectorySeparatorChar)
+            Нажать(Форма.Вверх)
+        Next
+        Assert.Equal(Path.GetPathRoot(Папка), Форма.Отображение.Text)
     End Sub
 
     <Fact>
