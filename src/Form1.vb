@@ -437,7 +437,7 @@ m1:
                 Exit Sub
             End Try
             Dim Directory As DirectoryInfo
-            For Each Directory In s.Matches2
+            For Each Directory In s.Subfolders
                 Try
                     'Узнаем информацию о файле, включая значок 
                     'ассоциации, системный атрибут, диалоговое имя или имя типа
@@ -513,7 +513,7 @@ m1:
             If Enc.DoesPasswordExist() = False Then
                 Создать_пароль()
             Else
-                Enc.c(Trim(Пароль.Text))
+                Enc.Проверить_пароль(Trim(Пароль.Text))
             End If
         End If
 
@@ -1208,7 +1208,7 @@ m:
             End Try
         Next Файл
         Dim Папка As DirectoryInfo
-        For Each Папка In s.Matches2
+        For Each Папка In s.Subfolders
             Try
                 SHGetFileInfo(Папка.FullName, 0, shfi, cbFileInfo, flags)
                 Dim Элемент As ListViewItem

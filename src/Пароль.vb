@@ -36,7 +36,7 @@ Public Class Пароль
     End Function
 
     'Проверка введённого пароля
-    Public Sub c(ByVal Текст As String)
+    Public Sub Проверить_пароль(ByVal Текст As String)
         If Not Шифрование.Совпадает(Текст, GetSetting("Power Encrypt", "Lock", "Password", "")) Then
             RaiseEvent Сообщение_об_ошибке("Wrong password.")
             Return

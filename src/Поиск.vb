@@ -7,7 +7,7 @@ Public Class Поиск
     'Найденные файлы
     Public ReadOnly Matches As New List(Of FileInfo)
     'Подпапки просмотренных папок
-    Public ReadOnly Matches2 As New List(Of DirectoryInfo)
+    Public ReadOnly Subfolders As New List(Of DirectoryInfo)
 
     Public Sub New(ByVal Маска As String)
         Me.Маска = Маска
@@ -17,7 +17,7 @@ Public Class Поиск
         Dim Каталог As New DirectoryInfo(Папка)
         Matches.AddRange(Каталог.GetFiles(Маска))
         For Each Подкаталог As DirectoryInfo In Каталог.GetDirectories()
-            Matches2.Add(Подкаталог)
+            Subfolders.Add(Подкаталог)
             If Подпапки Then Search(Подкаталог.FullName, True)
         Next
     End Sub
