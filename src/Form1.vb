@@ -65,7 +65,7 @@ Public Class Form1
             Выбор_файлов.Columns.Add("Creation time", 100, HorizontalAlignment.Left)
             Выбор_файлов.Columns.Add("Attributes", 100, HorizontalAlignment.Left)
             inSysIMageList(i) = SHGetFileInfo("", 0, shfi, Marshal.SizeOf(shfi), SHGFI.SYSICONINDEX Or i)
-            SendMessage(Выбор_файлов.Handle, LVM_SETIMAGELIST, i, (inSysIMageList(i)))
+            SendMessage(Выбор_файлов.Handle, LVM_SETIMAGELIST, i, inSysIMageList(i))
         Next i
     End Sub
 
@@ -136,7 +136,7 @@ Public Class Form1
                 Имя_файла = New FileInfo(Открыть_файл.FileName)
                 For I As Integer = 0 To Открыть_файл.FileNames.Length - 1
                     Try
-                        Имя_файла = New FileInfo(CType(Открыть_файл.FileNames.GetValue(I), String))
+                        Имя_файла = New FileInfo(Открыть_файл.FileNames(I))
                         SHGetFileInfo(Имя_файла.FullName, 0, shfi, cbFileInfo, flags)
                         'Задать информацию об элементе.
                         Dim Элемент As ListViewItem
@@ -169,7 +169,7 @@ Public Class Form1
             End Try
 m:
             Try
-                For I As Integer = 0 To CInt(Выбор_файлов.SelectedItems.Count) - 1
+                For I As Integer = 0 To Выбор_файлов.SelectedItems.Count - 1
                     If Выбор_файлов.SelectedItems.Count = 0 Then Exit For
                     Путь_файла = Список_файлов.Items.Item(Выбор_файлов.SelectedIndices(I))
                     Относительный_путь_файла = New FileInfo(Путь_файла)
@@ -489,7 +489,7 @@ m1:
 
         'Удалить элемент из списка
         If e.Button Is Удалить Then
-            For I As Integer = 0 To CInt(Выбор_файлов.SelectedItems.Count) - 1
+            For I As Integer = 0 To Выбор_файлов.SelectedItems.Count - 1
                 Try
                     Список_файлов.Items.RemoveAt(Выбор_файлов.SelectedIndices(I))
                     Выбор_файлов.Items.Remove(Выбор_файлов.SelectedItems(I))
@@ -533,7 +533,7 @@ m1:
             Имя_файла = New FileInfo(Открыть_файл.FileName)
             For I As Integer = 0 To Открыть_файл.FileNames.Length - 1
                 Try
-                    Имя_файла = New FileInfo(CType(Открыть_файл.FileNames.GetValue(I), String))
+                    Имя_файла = New FileInfo(Открыть_файл.FileNames(I))
                     SHGetFileInfo(Имя_файла.FullName, 0, shfi, cbFileInfo, flags)
                     Dim Элемент As ListViewItem
                     Элемент = Выбор_файлов.Items.Add(Имя_файла.Name, shfi.iIcon)
@@ -552,7 +552,7 @@ m1:
 
     Private Sub Просмотреть_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Просмотреть.Click
 
-        For I As Integer = 0 To CInt(Выбор_файлов.SelectedItems.Count) - 1
+        For I As Integer = 0 To Выбор_файлов.SelectedItems.Count - 1
             If File.Exists(Список_файлов.Items.Item(Выбор_файлов.SelectedIndices(I))) Then
                 System.Diagnostics.Process.Start(Список_файлов.Items.Item(Выбор_файлов.SelectedIndices(I)))
                 Exit Sub
@@ -574,7 +574,7 @@ m1:
         End Try
 m:
         Try
-            For I As Integer = 0 To CInt(Выбор_файлов.SelectedItems.Count) - 1
+            For I As Integer = 0 To Выбор_файлов.SelectedItems.Count - 1
                 If Выбор_файлов.SelectedItems.Count = 0 Then Exit For
                 Путь_файла = Список_файлов.Items.Item(Выбор_файлов.SelectedIndices(I))
                 Относительный_путь_файла = New FileInfo(Путь_файла)
@@ -793,7 +793,7 @@ m:
         End Try
 m:
         Try
-            For I As Integer = 0 To CInt(Выбор_файлов.SelectedItems.Count) - 1
+            For I As Integer = 0 To Выбор_файлов.SelectedItems.Count - 1
                 If Выбор_файлов.SelectedItems.Count = 0 Then Exit For
                 Путь_файла = Список_файлов.Items.Item(Выбор_файлов.SelectedIndices(I))
                 Относительный_путь_файла = New FileInfo(Путь_файла)
