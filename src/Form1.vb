@@ -238,7 +238,6 @@ m1:
                 'Параметрами являются имя папки и переключатель, 
                 'определяющий просмотр подкаталогов.
                 s.Search(Директория.SelectedPath, False)
-                Dim iFileCount As Integer = 0
                 Dim File As FileInfo
                 For Each File In s.Matches
                     Try
@@ -254,7 +253,6 @@ m1:
                         Элемент.SubItems.Add(CStr(File.Length))
                         Элемент.SubItems.Add(File.CreationTime.ToString())
                         Элемент.SubItems.Add(File.Attributes.ToString())
-                        iFileCount = iFileCount + 1
                     Catch ex As Exception
                         Exit For
                     End Try
@@ -282,7 +280,6 @@ m1:
                 'Параметрами являются имя папки и переключатель, 
                 'определяющий просмотр подкаталогов.
                 s.Search(Директория.SelectedPath, True)
-                Dim iFileCount As Integer = 0
                 Dim File As FileInfo
                 For Each File In s.Matches
                     Try
@@ -296,7 +293,6 @@ m1:
                         Элемент.SubItems.Add(CStr(File.Length))
                         Элемент.SubItems.Add(File.CreationTime.ToString())
                         Элемент.SubItems.Add(File.Attributes.ToString())
-                        iFileCount = iFileCount + 1
                     Catch ex As Exception
                         Exit For
                     End Try
@@ -320,7 +316,6 @@ m1:
             If Директория.ShowDialog = DialogResult.OK Then
                 Dim s As New Поиск(Название.Text + Расширения.Text)
                 s.Search(Директория.SelectedPath, False)
-                Dim iFileCount As Integer = 0
                 Dim File As FileInfo
                 For Each File In s.Matches
                     Try
@@ -333,7 +328,6 @@ m1:
                         Элемент.SubItems.Add(CStr(File.Length))
                         Элемент.SubItems.Add(File.CreationTime.ToString())
                         Элемент.SubItems.Add(File.Attributes.ToString())
-                        iFileCount = iFileCount + 1
                     Catch ex As Exception
                         Exit For
                     End Try
@@ -357,7 +351,6 @@ m1:
             If Директория.ShowDialog = DialogResult.OK Then
                 Dim s As New Поиск(Название.Text + Расширения.Text)
                 s.Search(Директория.SelectedPath, True)
-                Dim iFileCount As Integer = 0
                 Dim File As FileInfo
                 For Each File In s.Matches
                     Try
@@ -370,7 +363,6 @@ m1:
                         Элемент.SubItems.Add(CStr(File.Length))
                         Элемент.SubItems.Add(File.CreationTime.ToString())
                         Элемент.SubItems.Add(File.Attributes.ToString())
-                        iFileCount = iFileCount + 1
                     Catch ex As Exception
                         Exit For
                     End Try
@@ -407,7 +399,6 @@ m1:
             Dim shfi As New SHFILEINFO
             Dim cbFileInfo As Integer = Marshal.SizeOf(shfi)
             Dim flags As SHGFI = SHGFI.SYSICONINDEX Or SHGFI.SMALLICON
-            Dim iFileCount As Integer = 0
             Dim Файл As FileInfo
             For Each Файл In s.Matches
                 Try
@@ -425,7 +416,6 @@ m1:
                     Элемент.SubItems.Add(CStr(Файл.Length))
                     Элемент.SubItems.Add(Файл.CreationTime.ToString())
                     Элемент.SubItems.Add(Файл.Attributes.ToString())
-                    iFileCount = iFileCount + 1
                 Catch ex As Exception
                     Exit For
                 End Try
@@ -453,7 +443,6 @@ m1:
                     Элемент.SubItems.Add(Directory.Extension)
                     Элемент.SubItems.Add(Directory.CreationTime.ToString())
                     Элемент.SubItems.Add(Directory.Attributes.ToString())
-                    iFileCount = iFileCount + 1
                 Catch ex As Exception
 
                 End Try
@@ -630,7 +619,6 @@ m:
         If Директория.ShowDialog = DialogResult.OK Then
             Dim s As New Поиск(Расширения.Text)
             s.Search(Директория.SelectedPath, False)
-            Dim iFileCount As Integer = 0
             Dim File As FileInfo
             For Each File In s.Matches
                 Try
@@ -643,7 +631,6 @@ m:
                     Элемент.SubItems.Add(CStr(File.Length))
                     Элемент.SubItems.Add(File.CreationTime.ToString())
                     Элемент.SubItems.Add(File.Attributes.ToString())
-                    iFileCount = iFileCount + 1
                 Catch ex As Exception
                     Exit For
                 End Try
@@ -665,7 +652,6 @@ m:
         If Директория.ShowDialog = DialogResult.OK Then
             Dim s As New Поиск(Расширения.Text)
             s.Search(Директория.SelectedPath, True)
-            Dim iFileCount As Integer = 0
             Dim File As FileInfo
             For Each File In s.Matches
                 Try
@@ -678,7 +664,6 @@ m:
                     Элемент.SubItems.Add(CStr(File.Length))
                     Элемент.SubItems.Add(File.CreationTime.ToString())
                     Элемент.SubItems.Add(File.Attributes.ToString())
-                    iFileCount = iFileCount + 1
                 Catch ex As Exception
                     Exit For
                 End Try
@@ -699,7 +684,6 @@ m:
         If Директория.ShowDialog = DialogResult.OK Then
             Dim s As New Поиск(Название.Text + Расширения.Text)
             s.Search(Директория.SelectedPath, False)
-            Dim iFileCount As Integer = 0
             Dim File As FileInfo
             For Each File In s.Matches
                 Try
@@ -712,7 +696,6 @@ m:
                     Элемент.SubItems.Add(CStr(File.Length))
                     Элемент.SubItems.Add(File.CreationTime.ToString())
                     Элемент.SubItems.Add(File.Attributes.ToString())
-                    iFileCount = iFileCount + 1
                 Catch ex As Exception
                     Exit For
                 End Try
@@ -734,7 +717,6 @@ m:
         If Директория.ShowDialog = DialogResult.OK Then
             Dim s As New Поиск(Название.Text + Расширения.Text)
             s.Search(Директория.SelectedPath, True)
-            Dim iFileCount As Integer = 0
             Dim File As FileInfo
             For Each File In s.Matches
                 Try
@@ -747,7 +729,6 @@ m:
                     Элемент.SubItems.Add(CStr(File.Length))
                     Элемент.SubItems.Add(File.CreationTime.ToString())
                     Элемент.SubItems.Add(File.Attributes.ToString())
-                    iFileCount = iFileCount + 1
                 Catch ex As Exception
                     Exit For
                 End Try
@@ -866,7 +847,6 @@ m:
         If Директория.ShowDialog = DialogResult.OK Then
             Dim s As New Поиск(Расширения.Text)
             s.Search(Директория.SelectedPath, False)
-            Dim iFileCount As Integer = 0
             Dim File As FileInfo
             For Each File In s.Matches
                 Try
@@ -879,7 +859,6 @@ m:
                     Элемент.SubItems.Add(CStr(File.Length))
                     Элемент.SubItems.Add(File.CreationTime.ToString())
                     Элемент.SubItems.Add(File.Attributes.ToString())
-                    iFileCount = iFileCount + 1
                 Catch ex As Exception
                     Exit For
                 End Try
@@ -901,7 +880,6 @@ m:
         If Директория.ShowDialog = DialogResult.OK Then
             Dim s As New Поиск(Расширения.Text)
             s.Search(Директория.SelectedPath, True)
-            Dim iFileCount As Integer = 0
             Dim File As FileInfo
             For Each File In s.Matches
                 Try
@@ -914,7 +892,6 @@ m:
                     Элемент.SubItems.Add(CStr(File.Length))
                     Элемент.SubItems.Add(File.CreationTime.ToString())
                     Элемент.SubItems.Add(File.Attributes.ToString())
-                    iFileCount = iFileCount + 1
                 Catch ex As Exception
                  Exit For
                 End Try
@@ -934,7 +911,6 @@ m:
         If Директория.ShowDialog = DialogResult.OK Then
             Dim s As New Поиск(Название.Text + Расширения.Text)
             s.Search(Директория.SelectedPath, False)
-            Dim iFileCount As Integer = 0
             Dim File As FileInfo
             For Each File In s.Matches
                 Try
@@ -947,7 +923,6 @@ m:
                     Элемент.SubItems.Add(CStr(File.Length))
                     Элемент.SubItems.Add(File.CreationTime.ToString())
                     Элемент.SubItems.Add(File.Attributes.ToString())
-                    iFileCount = iFileCount + 1
                 Catch ex As Exception
                     Exit For
                 End Try
@@ -969,7 +944,6 @@ m:
         If Директория.ShowDialog = DialogResult.OK Then
             Dim s As New Поиск(Название.Text + Расширения.Text)
             s.Search(Директория.SelectedPath, True)
-            Dim iFileCount As Integer = 0
             Dim File As FileInfo
             For Each File In s.Matches
                 Try
@@ -982,7 +956,6 @@ m:
                     Элемент.SubItems.Add(CStr(File.Length))
                     Элемент.SubItems.Add(File.CreationTime.ToString())
                     Элемент.SubItems.Add(File.Attributes.ToString())
-                    iFileCount = iFileCount + 1
                 Catch ex As Exception
                     Exit For
                 End Try
@@ -1189,7 +1162,6 @@ m:
         Dim shfi As New SHFILEINFO
         Dim cbFileInfo As Integer = Marshal.SizeOf(shfi)
         Dim flags As SHGFI = SHGFI.SYSICONINDEX Or SHGFI.SMALLICON
-        I = 0
         Dim Файл As FileInfo
         For Each Файл In s.Matches
             Try
@@ -1202,7 +1174,6 @@ m:
                 Элемент.SubItems.Add(CStr(Файл.Length))
                 Элемент.SubItems.Add(Файл.CreationTime.ToString())
                 Элемент.SubItems.Add(Файл.Attributes.ToString())
-                I = I + 1
             Catch ex As Exception
                 Exit For
             End Try
@@ -1219,7 +1190,6 @@ m:
                 Элемент.SubItems.Add(Папка.Extension)
                 Элемент.SubItems.Add(Папка.CreationTime.ToString())
                 Элемент.SubItems.Add(Папка.Attributes.ToString())
-                I = I + 1
             Catch ex As Exception
 
             End Try
