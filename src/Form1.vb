@@ -23,7 +23,7 @@ Public Class Form1
     Public Shared Путь_файла As String
     Public Shared Пароль_папки As String
     Public Shared Относительный_путь_файла As FileInfo
-    Private Const MAX_PATH As Integer = 500
+    Private Const MAX_PATH As Integer = 260
     Private Шиф As Шифрование
     Public Сумма As Long
     Private Строка As String
