@@ -1094,7 +1094,7 @@ m:
             SaveSetting("Power Encrypt", "Lock", "Check First", CStr(Индекс))
             MsgBox("Start  " & CStr(Индекс) & " remained " & CStr(CDbl("30") - Индекс), MsgBoxStyle.Information, "Сообщение")
         End If
-        Прозрачность.Value = 15
+        Прозрачность.Value = Прозрачность.Maximum
         Выбрано.Text = "Selected " & CStr(Сумма) & " bytes"
         StartListViewIcons()
         Dim Маски() As String = {"*.*", "*.ani", "*.avi", "*.bmp", "*.doc", "*.gif", "*.htm", "*.html", "*.ico", "*.jpg", "*.mp3", "*.mpeg", "*.rar", "*.sys", "*.tif", "*.txt", "*.zip"}
@@ -1215,7 +1215,7 @@ m:
     End Sub
 
     Private Sub Прозрачность_Scroll(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Прозрачность.Scroll
-        Opacity = Прозрачность.Value / 15
+        Opacity = Прозрачность.Value / Прозрачность.Maximum
     End Sub
 
     Private Sub Form1_Closed(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Closed
